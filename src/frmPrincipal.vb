@@ -233,7 +233,7 @@ Public Class frmPrincipal
         GestorEventos.registraEvento(GestorEventos.TIPO_EVENTO.INFO, "Acceso a configuracion")
 
         frmConfig.cmbComm.Items.Clear()
-        For Each Str In RS232.getPortNames
+        For Each Str As String In RS232.getPortNames
             frmConfig.cmbComm.Items.Add(Str)
         Next
 

@@ -1,0 +1,35 @@
+Imports System.Security.Cryptography
+Imports System.Text
+
+''' <summary>
+''' Cifra cada registro de DSD.reg y events.reg con AES. La clave es el SHA-256 de la frase, cada
+''' texto lleva su propio IV delante y el resultado va en Base64 para ocupar una sola linea.
+''' </summary>
+Module Encriptador
+
+    Public Function AES_Encrypt(ByVal input As String, ByVal pass As String) As String
+        Using aes As Aes = Aes.Create()
+            aes.Key = SHA256.Create().ComputeHash(Encoding.UTF8.GetBytes(pass))
+            aes.GenerateIV()
+            Dim datos As Byte() = Encoding.UTF8.GetBytes(input)
+            Dim cifrado As Byte() = aes.CreateEncryptor().TransformFinalBlock(datos, 0, datos.Length)
+            Dim salida(aes.IV.Length + cifrado.Length - 1) As Byte
+            aes.IV.CopyTo(salida, 0)
+            cifrado.CopyTo(salida, aes.IV.Length)
+            Return Convert.ToBase64String(salida)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Lanza una excepcion si la linea no es un texto cifrado con la misma frase.
+    ''' </summary>
+    Public Function AES_Decrypt(ByVal input As String, ByVal pass As String) As String
+        Dim datos As Byte() = Convert.FromBase64String(input)
+        Using aes As Aes = Aes.Create()
+            aes.Key = SHA256.Create().ComputeHash(Encoding.UTF8.GetBytes(pass))
+            aes.IV = datos.Take(16).ToArray()
+            Return Encoding.UTF8.GetString(aes.CreateDecryptor().TransformFinalBlock(datos, 16, datos.Length - 16))
+        End Using
+    End Function
+
+End Module
