@@ -58,7 +58,7 @@ Module UDPComm
 
                 If miPeso.errNumSerie Then
                     enviaERROR(UDP_TIPOSERROR.NUM_SERIE_INCORRECTO)
-                    Return
+                    Continue While
                 End If
 
                 Select Case partes(0)
