@@ -8,14 +8,14 @@ Imports System.Text
 Module Encriptador
 
     Public Function AES_Encrypt(ByVal input As String, ByVal pass As String) As String
-        Using aes As Aes = Aes.Create()
-            aes.Key = SHA256.Create().ComputeHash(Encoding.UTF8.GetBytes(pass))
-            aes.GenerateIV()
+        Using cifrador As Aes = Aes.Create()
+            cifrador.Key = SHA256.Create().ComputeHash(Encoding.UTF8.GetBytes(pass))
+            cifrador.GenerateIV()
             Dim datos As Byte() = Encoding.UTF8.GetBytes(input)
-            Dim cifrado As Byte() = aes.CreateEncryptor().TransformFinalBlock(datos, 0, datos.Length)
-            Dim salida(aes.IV.Length + cifrado.Length - 1) As Byte
-            aes.IV.CopyTo(salida, 0)
-            cifrado.CopyTo(salida, aes.IV.Length)
+            Dim cifrado As Byte() = cifrador.CreateEncryptor().TransformFinalBlock(datos, 0, datos.Length)
+            Dim salida(cifrador.IV.Length + cifrado.Length - 1) As Byte
+            cifrador.IV.CopyTo(salida, 0)
+            cifrado.CopyTo(salida, cifrador.IV.Length)
             Return Convert.ToBase64String(salida)
         End Using
     End Function
@@ -25,10 +25,10 @@ Module Encriptador
     ''' </summary>
     Public Function AES_Decrypt(ByVal input As String, ByVal pass As String) As String
         Dim datos As Byte() = Convert.FromBase64String(input)
-        Using aes As Aes = Aes.Create()
-            aes.Key = SHA256.Create().ComputeHash(Encoding.UTF8.GetBytes(pass))
-            aes.IV = datos.Take(16).ToArray()
-            Return Encoding.UTF8.GetString(aes.CreateDecryptor().TransformFinalBlock(datos, 16, datos.Length - 16))
+        Using cifrador As Aes = Aes.Create()
+            cifrador.Key = SHA256.Create().ComputeHash(Encoding.UTF8.GetBytes(pass))
+            cifrador.IV = datos.Take(16).ToArray()
+            Return Encoding.UTF8.GetString(cifrador.CreateDecryptor().TransformFinalBlock(datos, 16, datos.Length - 16))
         End Using
     End Function
 
