@@ -90,6 +90,9 @@ Public Class Programa
                               Form = New frmPrincipal
                               AddHandler Form.Shown, Sub() listo.Set()
                               Application.Run(Form)
+                              ' Mono no mete NotifyIcon1 en components: sin esto lo desecha el finalizador, que
+                              ' espera a X para siempre al descargar el dominio y las pruebas no terminan.
+                              Form.NotifyIcon1.Dispose()
                           End Sub)
         hilo.SetApartmentState(ApartmentState.STA)
         hilo.Start()
