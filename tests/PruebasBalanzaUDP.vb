@@ -149,7 +149,8 @@ Public Class PruebasBalanzaUDP
         Peso(0.5D, 0, 128)
         Dim a As String = Envia("REGNOPES#2#1.50#A1#Pan").Split("#"c)(1)
         Dim b As String = Envia("REGNOPES#1#0.75#A2#Sal").Split("#"c)(1)
-        Dim carpeta As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        ' cups-pdf crea la carpeta con su primer PDF, que llega despues de la respuesta.
+        Dim carpeta As String = Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")).FullName
         Dim antes As DateTime = DateTime.Now.AddSeconds(-1)
         Dim xml As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "tiquet.xml")).Replace("{A}", a).Replace("{B}", b).Replace(vbLf, "").Replace("|", vbCrLf)
         Assert.Equal("OK", Envia("TIQUET#" & xml))
