@@ -8,6 +8,9 @@ Module GestorEventos
 
     Public NOMFICHERO As String = ".\events.reg"
     Private Const CRYPTKEY As String = "CLAVE_SECRETA_AQUI"
+    ' El hilo UDP y el de la interfaz escriben eventos a la vez (al cerrar el puerto UDP en
+    ' btnConfig_Click, por ejemplo): sin bloqueo el segundo no puede abrir el fichero.
+    Private ReadOnly bloqueoFichero As New Object
 
     Public Enum TIPO_EVENTO
         INFO = 0
@@ -86,9 +89,11 @@ Module GestorEventos
         Dim lstring As String = Format(Now(), "dd/MM/yyyy") & "#" & Format(Now(), "HH:mm:ss") & "#" & _
             pTipoEvento.ToString() & "#" & pTextoEvento
         Dim encryptedString As String = Encriptador.AES_Encrypt(lstring, CRYPTKEY)
-        Dim sw As New StreamWriter(NOMFICHERO, True)
-        sw.WriteLine(encryptedString)
-        sw.Close()
+        SyncLock bloqueoFichero
+            Dim sw As New StreamWriter(NOMFICHERO, True)
+            sw.WriteLine(encryptedString)
+            sw.Close()
+        End SyncLock
 
     End Sub
 

@@ -47,4 +47,13 @@ Public Class PruebasRegistros
         Assert.Equal({"b", "c"}, GestorEventos.getRegistros("14/12/2026", "15/12/2026").Select(Function(e) e.Texto))
         Assert.Empty(GestorEventos.getRegistros("17/12/2026", "18/12/2026"))
     End Sub
+
+    <Fact>
+    Public Sub EventosDesdeVariosHilosALaVez()
+        ' Como el hilo UDP y el de la interfaz al abrir la configuracion. Solo se cuentan estos: el hilo
+        ' UDP de un programa ya cerrado aun puede escribir su FALLO.
+        GestorEventos.NOMFICHERO = Path.GetTempFileName()
+        Threading.Tasks.Parallel.For(0, 400, Sub(i) GestorEventos.registraEvento(GestorEventos.TIPO_EVENTO.INFO, "hilo"))
+        Assert.Equal(400, File.ReadLines(GestorEventos.NOMFICHERO).Count(Function(l) Encriptador.AES_Decrypt(l, CLAVE).EndsWith("#INFO#hilo")))
+    End Sub
 End Class
