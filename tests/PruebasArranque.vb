@@ -38,10 +38,14 @@ Public Class PruebasArranque
         Dim carpeta As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "sb12-" & Guid.NewGuid().ToString("N"))).FullName
         Dim programa As Process = Arranca(carpeta)
         Try
-            ' Sin COM1 en la carpeta: el aviso, luego la configuracion, y el programa termina.
+            ' Sin COM1 en la carpeta: el aviso, luego la configuracion, y el programa termina. xdotool
+            ' sale con BadWindow si una ventana desaparece mientras recorre el arbol: entonces se repite.
             For Each titulo In {"SB12$", "Configuraci"}
-                Dim ventana As Process = Process.Start(New ProcessStartInfo("xdotool", $"search --sync --onlyvisible --name ""^{titulo}"" windowfocus --sync key Return") With {.UseShellExecute = False})
-                Assert.True(ventana.WaitForExit(15000) AndAlso ventana.ExitCode = 0, titulo)
+                Espera(Function()
+                           Dim ventana As Process = Process.Start(New ProcessStartInfo("xdotool", $"search --sync --onlyvisible --name ""^{titulo}"" windowfocus --sync key Return") With {.UseShellExecute = False})
+                           Assert.True(ventana.WaitForExit(15000), titulo)
+                           Return ventana.ExitCode = 0
+                       End Function)
             Next
             Assert.True(programa.WaitForExit(10000))
         Finally
