@@ -29,8 +29,8 @@ Public Class PruebasPuertos
     Public Sub BandejaYCierre()
         Using p As New Programa
             p.EnUI(Sub() p.Form.WindowState = FormWindowState.Minimized)
-            Espera(Function() Not p.Form.Visible)
-            Assert.True(p.Form.NotifyIcon1.Visible)
+            ' Form1_Resize oculta el formulario y despues muestra el icono: se esperan los dos.
+            Espera(Function() Not p.Form.Visible AndAlso p.Form.NotifyIcon1.Visible)
             p.EnUI(Sub() p.Form.Close())
             Assert.False(RS232.isOpen())
             Using libre As New UdpClient(8080)
