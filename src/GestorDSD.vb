@@ -162,7 +162,7 @@ Module GestorDSD
             hastaAlcanzado = False
         End Try
 
-        If Not hastaAlcanzado Then
+        If Not hastaAlcanzado OrElse nTransaccion > pHasta Then
             If sr IsNot Nothing Then sr.Close()
             Return lRegistros
         End If
@@ -174,23 +174,26 @@ Module GestorDSD
         ' empezamos a leer
         hastaAlcanzado = False
 
-        ' Errors in this pass are not caught and reach the caller.
-        While Not sr.EndOfStream And Not hastaAlcanzado
+        ' Errors in this pass are not caught and reach the caller; the file is closed either way.
+        Try
+            While Not sr.EndOfStream And Not hastaAlcanzado
 
-            strLine = sr.ReadLine()
-            decryptedString = Encriptador.AES_Decrypt(strLine, CRYPTKEY)
-            campos = decryptedString.Split("#"c)
-            nTransaccion = CInt(campos(1))
-            ' Comprobamos si hay que dejar de leer
-            hastaAlcanzado = nTransaccion > pHasta
+                strLine = sr.ReadLine()
+                decryptedString = Encriptador.AES_Decrypt(strLine, CRYPTKEY)
+                campos = decryptedString.Split("#"c)
+                nTransaccion = CInt(campos(1))
+                ' Comprobamos si hay que dejar de leer
+                hastaAlcanzado = nTransaccion > pHasta
 
-            If Not hastaAlcanzado Then
-                lRegistro = New RegistroDSD(decryptedString)
-                lRegistros.Add(lRegistro)
-            End If
+                If Not hastaAlcanzado Then
+                    lRegistro = New RegistroDSD(decryptedString)
+                    lRegistros.Add(lRegistro)
+                End If
 
-        End While
-        sr.Close()
+            End While
+        Finally
+            sr.Close()
+        End Try
         Return lRegistros
     End Function
 

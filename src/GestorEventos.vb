@@ -23,7 +23,7 @@ Module GestorEventos
     ''' <summary>
     ''' Returns events dated from pFechaDesde to pFechaHasta, both days included, and assumes dates
     ''' never go back down the file. Dates must match dd/MM/yyyy exactly or ParseExact throws, and
-    ''' nothing here is caught.
+    ''' nothing here is caught; the file is closed either way.
     ''' </summary>
     Public Function getRegistros(pFechaDesde As String, pFechaHasta As String) As List(Of Evento)
 
@@ -37,48 +37,50 @@ Module GestorEventos
         Dim fechahasta As Date
         Dim lEventos As List(Of Evento)
 
-        fechaDesde = DateTime.ParseExact(pFechaDesde, "dd/MM/yyyy", CultureInfo.InvariantCulture)
-        fechahasta = DateTime.ParseExact(pFechaHasta, "dd/MM/yyyy", CultureInfo.InvariantCulture)
-        lEventos = New List(Of Evento)
+        Try
+            fechaDesde = DateTime.ParseExact(pFechaDesde, "dd/MM/yyyy", CultureInfo.InvariantCulture)
+            fechahasta = DateTime.ParseExact(pFechaHasta, "dd/MM/yyyy", CultureInfo.InvariantCulture)
+            lEventos = New List(Of Evento)
 
 
-        ' leemos desde pFechaDesde
-        While Not sr.EndOfStream And Not hastaAlcanzado
-            strLine = sr.ReadLine()
-            decryptedString = Encriptador.AES_Decrypt(strLine, CRYPTKEY)
-            campoFecha = decryptedString.Split("#")(0)
-            fechaRegistro = DateTime.ParseExact(campoFecha, "dd/MM/yyyy", CultureInfo.InvariantCulture)
+            ' leemos desde pFechaDesde
+            While Not sr.EndOfStream And Not hastaAlcanzado
+                strLine = sr.ReadLine()
+                decryptedString = Encriptador.AES_Decrypt(strLine, CRYPTKEY)
+                campoFecha = decryptedString.Split("#")(0)
+                fechaRegistro = DateTime.ParseExact(campoFecha, "dd/MM/yyyy", CultureInfo.InvariantCulture)
 
-            hastaAlcanzado = Date.Compare(fechaRegistro, fechaDesde) >= 0
-        End While
+                hastaAlcanzado = Date.Compare(fechaRegistro, fechaDesde) >= 0
+            End While
 
-        If Not hastaAlcanzado Then
-            sr.Close()
-            Return lEventos
-        End If
-
-        ' empezamos a leer
-        lEventos.Add(New Evento(decryptedString))
-
-        hastaAlcanzado = False
-
-        ' leemos hasta pFechaHasta
-        While Not sr.EndOfStream And Not hastaAlcanzado
-
-            strLine = sr.ReadLine()
-            decryptedString = Encriptador.AES_Decrypt(strLine, CRYPTKEY)
-            campoFecha = decryptedString.Split("#")(0)
-            fechaRegistro = DateTime.ParseExact(campoFecha, "dd/MM/yyyy", CultureInfo.InvariantCulture)
-
-            ' Compares whole days, since the time is kept in another field.
-            hastaAlcanzado = Date.Compare(fechaRegistro, fechahasta) > 0
-            If Not hastaAlcanzado Then
-                lEventos.Add(New Evento(decryptedString))
+            If Not hastaAlcanzado OrElse Date.Compare(fechaRegistro, fechahasta) > 0 Then
+                Return lEventos
             End If
-        End While
 
-        sr.Close()
-        Return lEventos
+            ' empezamos a leer
+            lEventos.Add(New Evento(decryptedString))
+
+            hastaAlcanzado = False
+
+            ' leemos hasta pFechaHasta
+            While Not sr.EndOfStream And Not hastaAlcanzado
+
+                strLine = sr.ReadLine()
+                decryptedString = Encriptador.AES_Decrypt(strLine, CRYPTKEY)
+                campoFecha = decryptedString.Split("#")(0)
+                fechaRegistro = DateTime.ParseExact(campoFecha, "dd/MM/yyyy", CultureInfo.InvariantCulture)
+
+                ' Compares whole days, since the time is kept in another field.
+                hastaAlcanzado = Date.Compare(fechaRegistro, fechahasta) > 0
+                If Not hastaAlcanzado Then
+                    lEventos.Add(New Evento(decryptedString))
+                End If
+            End While
+
+            Return lEventos
+        Finally
+            sr.Close()
+        End Try
 
 
     End Function
@@ -86,7 +88,7 @@ Module GestorEventos
     Public Sub registraEvento(pTipoEvento As TIPO_EVENTO, pTextoEvento As String)
 
         ' The type is written by its enum name, such as FALLO, not its number.
-        Dim lstring As String = Format(Now(), "dd/MM/yyyy") & "#" & Format(Now(), "HH:mm:ss") & "#" & _
+        Dim lstring As String = Now().ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) & "#" & Format(Now(), "HH:mm:ss") & "#" & _
             pTipoEvento.ToString() & "#" & pTextoEvento
         Dim encryptedString As String = Encriptador.AES_Encrypt(lstring, CRYPTKEY)
         SyncLock bloqueoFichero

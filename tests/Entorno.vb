@@ -66,7 +66,7 @@ Public Class BalanzaPrueba
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        socat.Kill()
+        If Not socat.HasExited Then socat.Kill()
         socat.WaitForExit()
     End Sub
 End Class
@@ -134,7 +134,8 @@ Public Class Programa
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Not Form.IsDisposed Then EnUI(Sub() Form.Close())
+        ' Sin esperar: si el hilo de la interfaz ya acabo con una excepcion, Invoke no volveria.
+        If Not Form.IsDisposed Then Form.BeginInvoke(New Action(Sub() Form.Close()))
         hilo.Join(10000)
         Balanza.Dispose()
         AjustesPorDefecto()
@@ -159,6 +160,22 @@ Public Module Entorno
             Assert.True(DateTime.Now < limite, "tiempo agotado")
             Thread.Sleep(50)
         End While
+    End Sub
+
+    ''' <summary>
+    ''' Ejecuta accion con esa cultura en este hilo y en los del programa (el de la interfaz fuera de
+    ''' EnUI y el UDP, que no fijan la suya), y despues vuelve a la de antes.
+    ''' </summary>
+    Public Sub EnCultura(nombre As String, accion As Action)
+        Dim antes As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = CultureInfo.GetCultureInfo(nombre)
+        CultureInfo.DefaultThreadCurrentCulture = Thread.CurrentThread.CurrentCulture
+        Try
+            accion()
+        Finally
+            Thread.CurrentThread.CurrentCulture = antes
+            CultureInfo.DefaultThreadCurrentCulture = Nothing
+        End Try
     End Sub
 
     ''' <summary>Envia una orden del punto de venta por UDP y devuelve la respuesta.</summary>

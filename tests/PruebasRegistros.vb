@@ -21,6 +21,8 @@ Public Class PruebasRegistros
         Dim leido As New RegistroDSD(linea.Replace(",", "."))
         Assert.Equal(linea, leido.ToString())
         Assert.Equal(3.125D, leido.importe)
+        ' Con punto decimal en la cultura la coma sigue siendo la coma decimal.
+        EnCultura("en-US", Sub() Assert.Equal(3.125D, New RegistroDSD(linea).importe))
     End Sub
 
     <Fact>
@@ -46,6 +48,12 @@ Public Class PruebasRegistros
         GestorEventos.NOMFICHERO = Fichero({"13/12/2026#09:00:00#INFO#a", "14/12/2026#09:00:00#INFO#b", "14/12/2026#18:00:00#FALLO#c", "16/12/2026#09:00:00#INFO#d"})
         Assert.Equal({"b", "c"}, GestorEventos.getRegistros("14/12/2026", "15/12/2026").Select(Function(e) e.Texto))
         Assert.Empty(GestorEventos.getRegistros("17/12/2026", "18/12/2026"))
+        ' El primer evento desde la fecha inicial ya pasa de la final.
+        Assert.Empty(GestorEventos.getRegistros("15/12/2026", "15/12/2026"))
+        ' Una cultura con otro separador de fecha escribe el evento que luego se consulta.
+        EnCultura("de-DE", Sub() GestorEventos.registraEvento(GestorEventos.TIPO_EVENTO.INFO, "e"))
+        Dim hoy As String = Date.Today.ToString("dd/MM/yyyy")
+        Assert.Equal("e", GestorEventos.getRegistros(hoy, hoy).Last().Texto)
     End Sub
 
     <Fact>
