@@ -228,7 +228,7 @@ Module GestorTiquet
             e.Graphics.DrawString("----------------------------------------", fontRegistro, Brushes.Black, iniX, iniY)
         End If
 
-        stTotal = Math.Round(vTotal + CDec(miImporte), 2).ToString
+        stTotal = Math.Round(vTotal + Decimal.Parse(miImporte, CultureInfo.GetCultureInfo("es-ES")), 2).ToString
         iniY = iniY + paso
         e.Graphics.DrawString("       TOTAL EUROS:   " + stTotal, fontRegistro, Brushes.Black, iniX, iniY)
         iniY = iniY + paso
@@ -245,12 +245,12 @@ Module GestorTiquet
             miOut = miNodo.InnerText.Trim
             ' MOSTRAR UNICAMENTE LOS IMPUESTOS EN LOS QUE LA BASE IMPONIBLE NO ES 0
             Dim miImpuestoPorc As String
-            ' The text is split on CR only. A piece that is just an LF is dropped, and an LF left
-            ' at the start of a piece is removed by the Trim calls below.
+            ' The text is split on CR only. A piece that is empty or just an LF is dropped, and an
+            ' LF left at the start of a piece is removed by the Trim calls below.
             Dim cadena() As String = Split(miOut, Chr(13))
             miParte = 0
             For z = 0 To cadena.Length - 1
-                If cadena(z) <> Chr(10) Then
+                If cadena(z) <> Chr(10) AndAlso cadena(z) <> "" Then
                     totalImpuesto = Asc(cadena(z))
                     miCadena(miParte) = cadena(z)
                     miParte += 1
@@ -274,7 +274,7 @@ Module GestorTiquet
                     ' The tax amount is computed here from base and percentage rather than read
                     ' from the XML: 10,00 * 21 / 100 = 2,10. Math.Round on a Decimal rounds half
                     ' to even, so 0,125 becomes 0,12.
-                    Dim mTmp As Decimal = Math.Round((CDec(miBase) * CDec(miImpuestoPorc)) / 100, 2)
+                    Dim mTmp As Decimal = Math.Round((Decimal.Parse(miBase, CultureInfo.GetCultureInfo("es-ES")) * Decimal.Parse(miImpuestoPorc, CultureInfo.GetCultureInfo("es-ES"))) / 100, 2)
                     miImporteImpuesto = mTmp.ToString
                     e.Graphics.DrawString(miBase.PadLeft(7) + "       " + miImpuestoPorc.PadLeft(7) + "          " + miImporteImpuesto.PadLeft(7), fontRegistro, Brushes.Black, iniX, iniY)
                     If miRee <> "0,00" Then
@@ -288,13 +288,13 @@ Module GestorTiquet
         Next
         ' DATOS DEL COBRO
         miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/FORMASPAGO/FPAGO1/NOMBRE")
-        ' The first payment method always prints, and its IMPORTE must convert with CDec. Methods
+        ' The first payment method always prints, and its IMPORTE must be a comma-decimal number. Methods
         ' 2 and 3 print only when NOMBRE is not empty.
         stNumero = miNodo.InnerText.Trim.PadLeft(10)
         miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/FORMASPAGO/FPAGO1/IMPORTE")
         ' Rounding a Decimal only removes digits beyond the second and never adds any, so 5 prints
         ' as 5 and 5,1 as 5,1.
-        stTotal = Math.Round(CDec(miNodo.InnerText), 2).ToString
+        stTotal = Math.Round(Decimal.Parse(miNodo.InnerText, CultureInfo.GetCultureInfo("es-ES")), 2).ToString
         miOut = "  " + stNumero + "         " + stTotal.PadLeft(10)
         iniY = iniY + paso
         e.Graphics.DrawString("Importe cobrado (Imp. Inc.)", fontRegistro, Brushes.Black, iniX, iniY)
@@ -306,7 +306,7 @@ Module GestorTiquet
         If miNodo.InnerText.Trim <> "" Then
             stNumero = miNodo.InnerText.Trim.PadLeft(10)
             miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/FORMASPAGO/FPAGO2/IMPORTE")
-            stTotal = Math.Round(CDec(miNodo.InnerText), 2).ToString
+            stTotal = Math.Round(Decimal.Parse(miNodo.InnerText, CultureInfo.GetCultureInfo("es-ES")), 2).ToString
             miOut = "  " + stNumero + "         " + stTotal.PadLeft(10)
             iniY = iniY + paso
             e.Graphics.DrawString("Importe cobrado (Imp. Inc.)", fontRegistro, Brushes.Black, iniX, iniY)
@@ -318,7 +318,7 @@ Module GestorTiquet
         If miNodo.InnerText.Trim <> "" Then
             stNumero = miNodo.InnerText.Trim.PadLeft(10)
             miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/FORMASPAGO/FPAGO3/IMPORTE")
-            stTotal = Math.Round(CDec(miNodo.InnerText), 2).ToString
+            stTotal = Math.Round(Decimal.Parse(miNodo.InnerText, CultureInfo.GetCultureInfo("es-ES")), 2).ToString
             miOut = "  " + stNumero + "         " + stTotal.PadLeft(10)
             iniY = iniY + paso
             e.Graphics.DrawString("Importe cobrado (Imp. Inc.)", fontRegistro, Brushes.Black, iniX, iniY)
@@ -331,15 +331,15 @@ Module GestorTiquet
         miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/TOTAL")
         ' This total is read from the XML, not from vTotal, so it can differ from TOTAL EUROS
         ' printed above.
-        stTotal = Math.Round(CDec(miNodo.InnerText), 2).ToString
+        stTotal = Math.Round(Decimal.Parse(miNodo.InnerText, CultureInfo.GetCultureInfo("es-ES")), 2).ToString
         iniY = iniY + paso
         e.Graphics.DrawString("** TOTAL: . . . . . . ." + stTotal.PadLeft(10), fontRegistro, Brushes.Black, iniX, iniY)
         miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/ENTREGADO")
-        stTotal = Math.Round(CDec(miNodo.InnerText), 2).ToString
+        stTotal = Math.Round(Decimal.Parse(miNodo.InnerText, CultureInfo.GetCultureInfo("es-ES")), 2).ToString
         iniY = iniY + paso
         e.Graphics.DrawString("** ENTREGADO: . . . . ." + stTotal.PadLeft(10), fontRegistro, Brushes.Black, iniX, iniY)
         miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/DEVOLUCION")
-        stTotal = Math.Round(CDec(miNodo.InnerText), 2).ToString
+        stTotal = Math.Round(Decimal.Parse(miNodo.InnerText, CultureInfo.GetCultureInfo("es-ES")), 2).ToString
         iniY = iniY + paso
         e.Graphics.DrawString("** DEVOLUCION:  . . . ." + stTotal.PadLeft(10), fontRegistro, Brushes.Black, iniX, iniY)
         iniY = iniY + paso
@@ -408,6 +408,8 @@ Module GestorTiquet
         ' Everything is drawn on a single page. Rows beyond the printable area are not carried
         ' over to another page.
         e.HasMorePages = False
+        fontRegistro.Dispose()
+        fontTitulo.Dispose()
     End Sub
 
 End Module
