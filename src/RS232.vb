@@ -70,7 +70,7 @@ Module RS232
 
                 message = _serialPort.ReadLine()
 
-            Catch ex As TimeoutException
+            Catch ex As Exception
                 message = "ERROR"
             End Try
         End While

@@ -73,7 +73,7 @@ Module UDPComm
                         RS232.Write("T")
                         enviaOK()
                     Case "REGNOPES"
-                        Dim datos As RegistroDSD = SB12.GestorDSD.registraNOPESADO(CInt(partes(1)), CDec(partes(2).Replace(".", ",")), partes(3), partes(4), miPeso)
+                        Dim datos As RegistroDSD = SB12.GestorDSD.registraNOPESADO(CInt(partes(1)), Decimal.Parse(partes(2).Replace(".", ","), CultureInfo.GetCultureInfo("es-ES")), partes(3), partes(4), miPeso)
                         GestorEventos.registraEvento(GestorEventos.TIPO_EVENTO.COMANDO, "NO PESADO id=" & datos.NumTransaccion.ToString & " desde " & sendEndPoint.ToString)
                         sendUdpClient.Send(Encoding.ASCII.GetBytes(datos.ToString), datos.ToString.Length, sendEndPoint)
                         miPeso.comandoPosible = False
@@ -95,7 +95,7 @@ Module UDPComm
                             Exit Select
                         End If
 
-                        Dim datos As RegistroDSD = SB12.GestorDSD.registraPESADO(CDec(partes(1).Replace(".", ",")), partes(2), partes(3), miPeso)
+                        Dim datos As RegistroDSD = SB12.GestorDSD.registraPESADO(Decimal.Parse(partes(1).Replace(".", ","), CultureInfo.GetCultureInfo("es-ES")), partes(2), partes(3), miPeso)
                         GestorEventos.registraEvento(GestorEventos.TIPO_EVENTO.COMANDO, "PESADO id=" & datos.NumTransaccion.ToString & " desde " & sendEndPoint.ToString)
                         sendUdpClient.Send(Encoding.ASCII.GetBytes(datos.ToString), datos.ToString.Length, sendEndPoint)
                         miPeso.comandoPosible = False

@@ -49,9 +49,7 @@ Public Class frmPrincipal
             RS232.startRS232Comm(My.Settings.ComPort, My.Settings.Baud, My.Settings.DataBits, My.Settings.Paridad, My.Settings.Parada, My.Settings.HandShake, Chr(3), My.Settings.Intervalo + 500)
         Catch ex As Exception
             MsgBox("No se puede abrir el puerto serie, configure correctamente el programa")
-
             frmConfig.ShowDialog()
-
             End
         End Try
 
@@ -111,10 +109,10 @@ Public Class frmPrincipal
 
         If Not mensaje Is Nothing Then
 
-            If Not (mensaje = "ERROR") Then
+            If Not (mensaje = "ERROR") AndAlso mensaje.Length >= 56 Then
 
                 ' The frame must be at least 56 characters, with the two-character checksum at
-                ' positions 54 and 55.
+                ' positions 54 and 55; a shorter one shows the error state.
                 UDPComm.miPeso.Checksum = mensaje.Substring(54, 2)
 
                 Dim checksum = 0
@@ -131,13 +129,13 @@ Public Class frmPrincipal
                 Else
 
                     ' The decimal point is swapped only after the checksum has been verified,
-                    ' because the sum is taken over the raw frame. The comma lets the implicit
-                    ' string-to-number conversion below parse in a comma-decimal culture.
+                    ' because the sum is taken over the raw frame. The weights below are then parsed
+                    ' with the comma-decimal es-ES culture, whatever the machine's culture.
                     mensaje = mensaje.Replace(".", ",")
                     status = Asc(mensaje.Substring(45, 1))
 
-                    UDPComm.miPeso.Tara = mensaje.Substring(10, 8)
-                    UDPComm.miPeso.Neto = mensaje.Substring(1, 8)
+                    UDPComm.miPeso.Tara = Decimal.Parse(mensaje.Substring(10, 8), CultureInfo.GetCultureInfo("es-ES"))
+                    UDPComm.miPeso.Neto = Decimal.Parse(mensaje.Substring(1, 8), CultureInfo.GetCultureInfo("es-ES"))
                     ' Gross weight is derived, not read from the frame. For example, net 1,250
                     ' plus tare 0,100 gives 1,350.
                     UDPComm.miPeso.Bruto = UDPComm.miPeso.Neto + UDPComm.miPeso.Tara
@@ -188,8 +186,12 @@ Public Class frmPrincipal
         End If
 
         ' The request is sent on every tick, even after an error or when no frame arrived, so
-        ' polling never stops.
-        RS232.Write("I" + vbCrLf)
+        ' polling never stops; for the same reason a write that fails, as with the cable unplugged,
+        ' is ignored.
+        Try
+            RS232.Write("I" + vbCrLf)
+        Catch ex As Exception
+        End Try
 
         tmrBalanza.Enabled = True
 
@@ -239,9 +241,21 @@ Public Class frmPrincipal
 
         frmConfig.ShowDialog()
 
-        UDPComm.startUDPComm(My.Settings.UDPlocal, My.Settings.UDPremoto)
-        RS232.startRS232Comm(My.Settings.ComPort, My.Settings.Baud, My.Settings.DataBits, My.Settings.Paridad, My.Settings.Parada, My.Settings.HandShake, Chr(3), My.Settings.Intervalo + 500)
-
+        ' A port that cannot open with the saved settings is handled as at start.
+        Try
+            UDPComm.startUDPComm(My.Settings.UDPlocal, My.Settings.UDPremoto)
+        Catch ex As Exception
+            MsgBox("No se puede abrir el puerto de red, configure correctamente el programa")
+            frmConfig.ShowDialog()
+            End
+        End Try
+        Try
+            RS232.startRS232Comm(My.Settings.ComPort, My.Settings.Baud, My.Settings.DataBits, My.Settings.Paridad, My.Settings.Parada, My.Settings.HandShake, Chr(3), My.Settings.Intervalo + 500)
+        Catch ex As Exception
+            MsgBox("No se puede abrir el puerto serie, configure correctamente el programa")
+            frmConfig.ShowDialog()
+            End
+        End Try
 
         tmrBalanza.Interval = My.Settings.Intervalo
         If tmrBalanza.Interval > 0 Then

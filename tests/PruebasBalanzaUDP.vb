@@ -34,6 +34,11 @@ Public Class PruebasBalanzaUDP
                    Assert.Equal("10000", p.Form.lblNumSerie.Text)
                    Assert.True(p.Form.lblEstable.Visible)
                End Sub)
+        ' Con punto decimal en la cultura la trama se lee igual.
+        EnCultura("en-US", Sub()
+                               Peso(1.25D, 0.1D, 128 + 4)
+                               Assert.Equal({1.25D, 0.1D}, {UDPComm.miPeso.Neto, UDPComm.miPeso.Tara})
+                           End Sub)
     End Sub
 
     <Fact>
@@ -57,6 +62,10 @@ Public Class PruebasBalanzaUDP
         p.Balanza.Trama = Nothing
         Espera(Function() UDPComm.miPeso.NumSerie = "ERROR")
         p.EnUI(Sub() Assert.Equal("ERROR", p.Form.lblNumSerie.Text))
+        Peso(0, 0, 136)
+        ' Una trama corta da el estado de error y el sondeo sigue.
+        p.Balanza.Trama = System.Text.Encoding.ASCII.GetBytes(" 0001.250" & ChrW(3))
+        Espera(Function() UDPComm.miPeso.NumSerie = "ERROR")
         Peso(0, 0, 136)
     End Sub
 
@@ -100,6 +109,8 @@ Public Class PruebasBalanzaUDP
         Assert.DoesNotContain("Pan", ultima)
         Assert.DoesNotContain("NOPESADO", ultima)
         Assert.Equal(respuesta, GestorDSD.getRegistro(CInt(campos(1))).ToString())
+        ' Con punto decimal en la cultura el precio se lee igual.
+        EnCultura("en-US", Sub() Assert.Equal("3.00", Envia("REGNOPES#2#1.50#SKU1#Pan").Split("#"c)(8)))
         p.EsperaPeso()
         p.EnUI(Sub()
                    Assert.Equal(FormatCurrency(1.5D), p.Form.lblPrecio.Text)
@@ -200,7 +211,8 @@ Public Class PruebasBalanzaUDP
             p.EnUI(Sub() opciones.btnEventos.PerformClick())
             Dim eventos As frmEventos = p.Ventana("Registro de Eventos")
             p.EnUI(Sub()
-                       eventos.btnBuscar.PerformClick()
+                       ' Las fechas de los selectores no dependen del separador de la cultura.
+                       EnCultura("de-DE", Sub() eventos.btnBuscar.PerformClick())
                        Dim ultima As DataGridViewRow = eventos.gridRegistros.Rows(eventos.gridRegistros.Rows.Count - 1)
                        Assert.Equal({hoy, "INFO", "Consulta del registro de eventos"},
                                     {ultima.Cells("Fecha").Value, ultima.Cells("Tipo").Value, ultima.Cells("Texto").Value})

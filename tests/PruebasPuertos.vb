@@ -26,6 +26,19 @@ Public Class PruebasPuertos
     End Sub
 
     <Fact>
+    Public Sub BalanzaDesconectadaDaErrorYElSondeoSigue()
+        Using p As New Programa
+            ' Sin el otro extremo del pseudoterminal, como con el cable suelto: la lectura llega vacia y la
+            ' escritura de "I" agota su tiempo. Cada vuelta es un tick entero.
+            Process.Start("pkill", $"-f {p.Balanza.Carpeta}/COM1").WaitForExit()
+            For vuelta = 1 To 3
+                UDPComm.miPeso.NumSerie = Nothing
+                Espera(Function() UDPComm.miPeso.NumSerie = "ERROR")
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BandejaYCierre()
         Using p As New Programa
             p.EnUI(Sub() p.Form.WindowState = FormWindowState.Minimized)
