@@ -288,8 +288,8 @@ Module GestorTiquet
         Next
         ' DATOS DEL COBRO
         miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/FORMASPAGO/FPAGO1/NOMBRE")
-        ' The first payment method always prints, and its IMPORTE must be a comma-decimal number. Methods
-        ' 2 and 3 print only when NOMBRE is not empty.
+        ' The first payment method always prints, and its IMPORTE must be a comma-decimal number.
+        ' Methods 2 and 3 print only when NOMBRE is not empty.
         stNumero = miNodo.InnerText.Trim.PadLeft(10)
         miNodo = miXML.DocumentElement.SelectSingleNode("COBRO/FORMASPAGO/FPAGO1/IMPORTE")
         ' Rounding a Decimal only removes digits beyond the second and never adds any, so 5 prints
