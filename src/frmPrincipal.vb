@@ -49,7 +49,9 @@ Public Class frmPrincipal
             RS232.startRS232Comm(My.Settings.ComPort, My.Settings.Baud, My.Settings.DataBits, My.Settings.Paridad, My.Settings.Parada, My.Settings.HandShake, Chr(3), My.Settings.Intervalo + 500)
         Catch ex As Exception
             MsgBox("No se puede abrir el puerto serie, configure correctamente el programa")
+
             frmConfig.ShowDialog()
+
             End
         End Try
 
