@@ -4,11 +4,11 @@ Public Class Peso
     Private mTara As Decimal
     Private mNeto As Decimal
     Private mEstable As Boolean
-    Private pIndCero As Boolean
-    Private pIndTara As Boolean
-    Private pIndPMin As Boolean
-    Private pIndPFijo As Boolean
-    Private pChecksup As String
+    Private mIndCero As Boolean
+    Private mIndTara As Boolean
+    Private mIndPMin As Boolean
+    Private mIndPFijo As Boolean
+    Private mChecksum As String
     Private mComandoPosible As Boolean
     Private mErrNumSerie As Boolean
     Private mPrecio As Decimal
@@ -61,46 +61,46 @@ Public Class Peso
 
     Public Property IndCero As Boolean
         Get
-            Return pIndCero
+            Return mIndCero
         End Get
         Set(value As Boolean)
-            pIndCero = value
+            mIndCero = value
         End Set
     End Property
 
     Public Property IndTara As Boolean
         Get
-            Return pIndTara
+            Return mIndTara
         End Get
         Set(value As Boolean)
-            pIndTara = value
+            mIndTara = value
         End Set
     End Property
 
     Public Property IndPMin As Boolean
         Get
-            Return pIndPMin
+            Return mIndPMin
         End Get
         Set(value As Boolean)
-            pIndPMin = value
+            mIndPMin = value
         End Set
     End Property
 
     Public Property IndPFijo As Boolean
         Get
-            Return pIndPFijo
+            Return mIndPFijo
         End Get
         Set(value As Boolean)
-            pIndPFijo = value
+            mIndPFijo = value
         End Set
     End Property
 
     Public Property Checksum As String
         Get
-            Return pChecksup
+            Return mChecksum
         End Get
         Set(value As String)
-            pChecksup = value
+            mChecksum = value
         End Set
     End Property
 
