@@ -14,7 +14,7 @@ Public Class frmPrincipal
         UDPComm.stopUDPComm()
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmPrincipal_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = "SB12 v." + Application.ProductVersion
         panelDisplay.BackColor = My.Settings.ColorFondo
         panelDisplay.ForeColor = My.Settings.ColorDisplay
@@ -64,7 +64,7 @@ Public Class frmPrincipal
 
     'minimise to tray
 
-    Private Sub Form1_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
+    Private Sub frmPrincipal_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         If Me.WindowState = FormWindowState.Minimized Then
             Me.Visible = False
             Me.NotifyIcon1.Visible = True

@@ -42,7 +42,7 @@ Public Class PruebasPuertos
     Public Sub BandejaYCierre()
         Using p As New Programa
             p.EnUI(Sub() p.Form.WindowState = FormWindowState.Minimized)
-            ' Form1_Resize oculta el formulario y despues muestra el icono: se esperan los dos.
+            ' frmPrincipal_Resize oculta el formulario y despues muestra el icono: se esperan los dos.
             Espera(Function() Not p.Form.Visible AndAlso p.Form.NotifyIcon1.Visible)
             p.EnUI(Sub() p.Form.Close())
             Assert.False(RS232.isOpen())
