@@ -105,8 +105,6 @@ Public Class frmPrincipal
         ' tick finishes.
         tmrBalanza.Enabled = False
 
-        Dim testado = ""
-
         mensaje = RS232.getLastMessage
 
         If Not mensaje Is Nothing Then
@@ -122,11 +120,10 @@ Public Class frmPrincipal
                 ' The sum covers every character except the last two. It is compared as a hex
                 ' suffix, so a sum of 6719 (hex 1A3F) matches a field of "3F".
                 For i = 0 To mensaje.Length - 3
-                    testado &= Asc(mensaje.Substring(i, 1)).ToString + " - "
                     checksum += Asc(mensaje.Substring(i, 1))
                 Next
 
-                If Not Hex(checksum).ToString.EndsWith(UDPComm.miPeso.Checksum) Then
+                If Not Hex(checksum).EndsWith(UDPComm.miPeso.Checksum) Then
                     ponErrorPeso()
                 Else
 
