@@ -208,7 +208,6 @@ Module GestorDSD
         Dim campos As String() = Nothing
         Dim nTransaccion As Integer
         Dim hastaAlcanzado As Boolean = False ' cuando se ha alcanzado el numtransaccion buscado
-        Dim lRegistros As List(Of RegistroDSD) = New List(Of RegistroDSD)
         Dim lRegistro As RegistroDSD = New RegistroDSD()
         Dim sr As StreamReader = Nothing
 
