@@ -21,7 +21,7 @@ Module GestorTiquet
     ''' ticket to the default printer.
     ''' </summary>
     Public Sub imprimeTiquet(ByVal pCadena As String)
-        'el pCadena debe ser un documento con la codificaci³n del tiquet
+        'el pCadena debe ser un documento con la codificación del tiquet
         Dim print As New System.Drawing.Printing.PrintDocument
         miXML = New XmlDocument
         miXML.LoadXml(pCadena)
@@ -29,8 +29,7 @@ Module GestorTiquet
         ' The handler must be attached before Print, which raises PrintPage.
         AddHandler print.PrintPage, AddressOf print_PrintPage
         Dim prvDialog As New PrintPreviewDialog
-        Dim frmPrv As Form = prvDialog
-        frmPrv.WindowState = FormWindowState.Maximized
+        prvDialog.WindowState = FormWindowState.Maximized
         print.Print()
     End Sub
     ''' <summary>
@@ -186,10 +185,9 @@ Module GestorTiquet
                 Console.WriteLine(miNodo.Name + " " + miNodo.InnerText)
                 iniY = iniY + paso
                 e.Graphics.DrawString(miNodo.InnerText.Trim, fontRegistro, Brushes.Black, iniX, iniY)
-                miOut = miRegistroDSD.TipoRegistro
-                ' A record of type "0" shows PesoNeto with three decimals. Every other type shows
+                ' A PESADO record shows PesoNeto with three decimals. Every other type shows
                 ' Unidades as a whole number.
-                If miRegistroDSD.TipoRegistro = "0" Then
+                If miRegistroDSD.TipoRegistro = RegistroDSD.TIPOREGISTRODSD.PESADO Then
                     vTituloUnidades = miRegistroDSD.PesoNeto.ToString("0.000")
                 Else
                     vTituloUnidades = miRegistroDSD.Unidades.ToString("0")
@@ -363,7 +361,6 @@ Module GestorTiquet
         e.Graphics.DrawString("Le atendió " + miOut, fontRegistro, Brushes.Black, iniX, iniY)
         Dim miTexto1 As String = ""
         Dim miTexto2 As String = ""
-        Dim miTexo3 As String = ""
         ' NOTAS 1 Y 2
         iniY = iniY + paso
         miNodo = miXML.DocumentElement.SelectSingleNode("PIE/NOTAS1")
